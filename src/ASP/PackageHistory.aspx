@@ -52,13 +52,13 @@
                                         Sno.
                                     </th>
                                     <th style="color: #333;">
-                                        Patient
-                                    </th>
-                                    <th style="color: #333;">
                                         Package
                                     </th>
                                     <th style="color: #333;">
                                         Booking Date
+                                    </th>
+                                    <th style="color: #333;">
+                                        Patient
                                     </th>
                                     <th style="color: #333;">
                                         Status
@@ -129,6 +129,7 @@
                         </table>
                     </FooterTemplate>
                 </asp:Repeater>
+            </div>
                 <input type="button" id="btndummy" runat="server" style="display: none;" />
             <input type="button" id="btndummy1" runat="server" style="display: none;" />
         </ContentTemplate>
