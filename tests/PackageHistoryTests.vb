@@ -1,0 +1,84 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Package History, served by the portal that start.sh starts, on the sample data of db/data.sql:
+''' portal user 1 has bookings 101 to 105 and 108 at MH01 (the installation's hospital) and 106
+''' and 107 at MH02; user 2's booking 201 and user 3's 301 are never user 1's.
+''' </summary>
+Public Class PackageHistoryTests
+    <Fact>
+    Public Sub OpensWithTheUsersBookingsAtTheInstallationsHospital()
+        Dim visit = Portal.SignedIn("1")
+        Assert.Matches("<option selected=""selected"" value=""MH01"">City General Hospital</option>\s*<option value=""MH02"">Lakeside Hospital</option>\s*</select>", visit.Html)
+        Assert.Matches("<option selected=""selected"" value=""All"">ALL</option>\s*<option value=""MH01000010""[^>]*>JOHN SMITH</option>\s*<option value=""M11""[^>]*>MARY SMITH</option>\s*</select>", visit.Html)
+        Assert.Matches("Sno\.\s*</th>\s*<th[^>]*>\s*Package\s*</th>\s*<th[^>]*>\s*Booking Date\s*</th>\s*<th[^>]*>\s*Patient\s*</th>", visit.Html)
+        Assert.Equal({"101", "105", "102", "104", "108", "103"}.OrderBy(Function(s) s), visit.Bookings().OrderBy(Function(s) s))
+        Assert.Matches("<td>\s*2\s*<input[^>]*>[\s\S]*Master Health Check\s*</td>\s*<td>\s*" & Date.Today.ToString("dd\/MM\/yyyy") & "\s*<input[^>]*>\s*</td>\s*<td>\s*Mr\.John Smith\s*</td>", visit.Row("101"))
+    End Sub
+
+    <Fact>
+    Public Sub ChangingTheHospitalShowsItsBookings()
+        Dim visit = Portal.SignedIn("1")
+        visit.PostBack("cmbHospital", "cmbHospital", "MH02")
+        Assert.Equal({"106", "107"}, visit.Bookings())
+        Assert.Contains("<option selected=""selected"" value=""MH02"">", visit.Html)
+    End Sub
+
+    <Fact>
+    Public Sub AVisitorWithoutAPortalUserIsSentToSignInAndBack()
+        Dim visit As New Portal
+        visit.Send(Portal.PagePath)
+        Assert.Equal({"/PP/Login.aspx"}, visit.Redirects)
+        Assert.DoesNotContain("rptList", visit.Html)
+        visit.Send("/PP/Login.aspx", New Dictionary(Of String, String) From {{"PortalUserCode", "2"}})
+        Assert.Equal(Portal.PagePath, visit.Redirects.Last())
+        Assert.Equal({"201"}, visit.Bookings())
+    End Sub
+
+    <Fact>
+    Public Sub AFailureLoadingPatientsIsLoggedAndThePageStillOpens()
+        Dim log As String = Path.Combine(Portal.SiteFolder(), "App_Data", "ErrorLog.txt")
+        Dim before As Long = If(File.Exists(log), New FileInfo(log).Length, 0)
+        ' User 3's only link is inactive, so FillPatient's CopyToDataTable has no rows to copy.
+        Dim visit = Portal.SignedIn("3")
+        Assert.Equal({"301"}, visit.Bookings())
+        Assert.DoesNotContain("<option", Regex.Match(visit.Html, "<select name=""cmbPatient"".*?</select>", RegexOptions.Singleline).Value)
+        Using reader As New StreamReader(log)
+            reader.BaseStream.Seek(before, SeekOrigin.Begin)
+            Assert.Matches("Method : FillPatient , Exception: .*PackageHistory\.aspx[\s\S]*InvalidOperationException", reader.ReadToEnd())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelShowsOnlyForUnbilledActiveBookingsOfTheLastThreeDays()
+        Dim visit = Portal.SignedIn("1")
+        For Each booking In {"101", "102", "108"}
+            Assert.Contains("class=""ActionButton cancel""", visit.Row(booking))
+        Next
+        ' 105 is billed, 103 was booked ten days ago, 104 is cancelled.
+        For Each booking In {"105", "103", "104"}
+            Assert.DoesNotContain("ActionButton", visit.Row(booking))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub StatusShowsCancelledOnlyForCancelledBookings()
+        Dim visit = Portal.SignedIn("1")
+        Assert.Contains("<b>Cancelled</b>", visit.Row("104"))
+        For Each booking In {"101", "102", "103", "105", "108"}
+            Assert.Contains("<b>Active</b>", visit.Row(booking))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TheHospitalBlockIsHiddenWhenOnlyOneHospitalIsActive()
+        Assert.DoesNotMatch("id=""divHospital""[^>]*display", Portal.SignedIn("1").Html)
+        Portal.Execute("UPDATE MULTIHOSPITAL SET Active = 'N' WHERE MH_Code = 'MH02'")
+        Try
+            Assert.Matches("<div id=""divHospital"" class=""option_box"" style=""display:none;"">", Portal.SignedIn("1").Html)
+        Finally
+            Portal.Execute("UPDATE MULTIHOSPITAL SET Active = 'Y' WHERE MH_Code = 'MH02'")
+        End Try
+    End Sub
+End Class
