@@ -9,6 +9,26 @@
     <link href="css/responsive.css" rel="stylesheet" type="text/css" />
     <link href="CSS/buttons.css" rel="stylesheet" type="text/css" />
     <meta name="viewport" content="width=device-width, initial-scale=1">
+    <script src="../Scripts/jquery-1.10.2.min.js" type="text/javascript"></script>
+    <script type="text/javascript">
+        // Shows a message of the given type, such as info, below the bookings.
+        function ShowError(type, message) {
+            $('#divMessage').attr('class', type).text(message).show();
+        }
+        // The UpdatePanel replaces its content on each partial postback, so the handlers are
+        // bound through the document. A row's inputs carry a row suffix in their ids.
+        $(document).on('click', '.ActionButton.cancel', function () {
+            var row = $(this).closest('tr');
+            $('#hidpbslno').val(row.find('input[id*="hidPbcslno"]').val());
+            $('#hidprslno').val(row.find('input[id*="hidPrslno"]').val());
+            $('#hidnewpat').val(row.find('input[id*="hidnewpat"]').val());
+            $('#btndummy').click();
+        });
+        $(document).on('change', '#cmbPatient', function () {
+            $('#hidMemberslno').val($(this).find('option:selected').data('memberid'));
+            $('#btndummy1').click();
+        });
+    </script>
 </head>
 <body>
     <form id="form1" runat="server">
@@ -129,7 +149,11 @@
                         </table>
                     </FooterTemplate>
                 </asp:Repeater>
+                <div id="divMessage" style="display: none;"></div>
             </div>
+            <div id="BodyCover" style="display: none; position: fixed; top: 0; left: 0; width: 100%; height: 100%; background-color: #000; opacity: 0.3; z-index: 100;"></div>
+            <div id="AppDialog01" style="display: none; position: fixed; top: 40%; left: 50%; width: 200px; margin-left: -100px; padding: 10px; background-color: #fff; text-align: center; z-index: 101;">
+                Please wait...</div>
                 <input type="button" id="btndummy" runat="server" style="display: none;" />
             <input type="button" id="btndummy1" runat="server" style="display: none;" />
         </ContentTemplate>
