@@ -81,4 +81,31 @@ Public Class PackageHistoryTests
             Portal.Execute("UPDATE MULTIHOSPITAL SET Active = 'Y' WHERE MH_Code = 'MH02'")
         End Try
     End Sub
+    <Fact>
+    Public Sub CancellingABookingMarksItCancelledAndSaysSo()
+        Dim visit = Portal.SignedIn("1")
+        Assert.Contains("<script src=""../Scripts/jquery-1.10.2.min.js""", visit.Html)
+        Assert.Contains("function ShowError(type, message)", visit.Html)
+        Call New Portal().Send("/Scripts/jquery-1.10.2.min.js")
+        Try
+            visit.PostBack("btndummy", "hidpbslno", "101", "hidprslno", "501", "hidnewpat", "N")
+            Assert.Equal("Y", Portal.Execute("SELECT PBC_CANCEL FROM PACKAGEBOOKING WHERE PBC_SLNO = 101"))
+            Assert.Contains("ShowError('info', 'Package cancelled successfully')", visit.Html)
+            Assert.Contains("<b>Cancelled</b>", visit.Row("101"))
+            Assert.DoesNotContain("ActionButton", visit.Row("101"))
+        Finally
+            Portal.Execute("UPDATE PACKAGEBOOKING SET PBC_CANCEL = 'N' WHERE PBC_SLNO = 101")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingAPatientShowsOnlyTheirBookings()
+        Dim visit = Portal.SignedIn("1")
+        visit.PostBack("btndummy1", "cmbPatient", "MH01000010", "hidMemberslno", "10")
+        Assert.Equal({"105", "101", "103"}, visit.Bookings())
+        visit.PostBack("btndummy1", "cmbPatient", "M11", "hidMemberslno", "11")
+        Assert.Equal({"102", "104", "108"}, visit.Bookings())
+        visit.PostBack("btndummy1", "cmbPatient", "All", "hidMemberslno", "")
+        Assert.Equal(6, visit.Bookings().Count)
+    End Sub
 End Class
