@@ -74,11 +74,11 @@ Public Class PackageHistoryTests
     <Fact>
     Public Sub TheHospitalBlockIsHiddenWhenOnlyOneHospitalIsActive()
         Assert.DoesNotMatch("id=""divHospital""[^>]*display", Portal.SignedIn("1").Html)
-        Portal.Execute("UPDATE MULTIHOSPITAL SET Active = 'N' WHERE MH_Code = 'MH02'")
+        Portal.Execute("UPDATE MULTIHOSPITAL SET Active = @p0 WHERE MH_Code = @p1", "N", "MH02")
         Try
             Assert.Matches("<div id=""divHospital"" class=""option_box"" style=""display:none;"">", Portal.SignedIn("1").Html)
         Finally
-            Portal.Execute("UPDATE MULTIHOSPITAL SET Active = 'Y' WHERE MH_Code = 'MH02'")
+            Portal.Execute("UPDATE MULTIHOSPITAL SET Active = @p0 WHERE MH_Code = @p1", "Y", "MH02")
         End Try
     End Sub
     <Fact>
@@ -89,12 +89,12 @@ Public Class PackageHistoryTests
         Call New Portal().Send("/Scripts/jquery-1.10.2.min.js")
         Try
             visit.PostBack("btndummy", "hidpbslno", "101", "hidprslno", "501", "hidnewpat", "N")
-            Assert.Equal("Y", Portal.Execute("SELECT PBC_CANCEL FROM PACKAGEBOOKING WHERE PBC_SLNO = 101"))
+            Assert.Equal("Y", Portal.Execute("SELECT PBC_CANCEL FROM PACKAGEBOOKING WHERE PBC_SLNO = @p0", 101))
             Assert.Contains("ShowError('info', 'Package cancelled successfully')", visit.Html)
             Assert.Contains("<b>Cancelled</b>", visit.Row("101"))
             Assert.DoesNotContain("ActionButton", visit.Row("101"))
         Finally
-            Portal.Execute("UPDATE PACKAGEBOOKING SET PBC_CANCEL = 'N' WHERE PBC_SLNO = 101")
+            Portal.Execute("UPDATE PACKAGEBOOKING SET PBC_CANCEL = @p0 WHERE PBC_SLNO = @p1", "N", 101)
         End Try
     End Sub
 

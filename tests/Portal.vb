@@ -80,11 +80,17 @@ Public Class Portal
         Return Path.Combine(folder.FullName, "src")
     End Function
 
-    ''' <summary>Runs SQL on the portal database, with the site's own connection string.</summary>
-    Public Shared Function Execute(ByVal sql As String) As Object
+    ''' <summary>
+    ''' Runs SQL on the portal database, with the site's own connection string; the values are the
+    ''' parameters @p0, @p1 and so on.
+    ''' </summary>
+    Public Shared Function Execute(ByVal sql As String, ParamArray ByVal values() As Object) As Object
         Dim config = XDocument.Load(Path.Combine(SiteFolder(), "Web.config"))
         Dim connectionString As String = config...<connectionStrings>.<add>.First().@connectionString
         Using connection As New MySqlConnection(connectionString), command As New MySqlCommand(sql, connection)
+            For i As Integer = 0 To values.Length - 1
+                command.Parameters.AddWithValue("@p" & i, values(i))
+            Next
             connection.Open()
             Return command.ExecuteScalar()
         End Using
