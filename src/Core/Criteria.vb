@@ -6,12 +6,16 @@ Namespace Cylaza.Mediware.CAS.Core
     ''' unless its conjunction says otherwise. The values go into the command as parameters.
     ''' </summary>
     Public Class Criteria
-        Private ReadOnly _items As New List(Of String())
-        Private ReadOnly _values As New List(Of Object)
+        Private Structure Condition
+            Public Conjunction As String
+            Public Test As String
+            Public Value As Object
+        End Structure
+
+        Private ReadOnly _conditions As New List(Of Condition)
 
         Public Sub Add(ByVal field As String, ByVal [operator] As String, ByVal value As Object, ByVal conjunction As String)
-            _items.Add(New String() {field, [operator], If(String.IsNullOrEmpty(conjunction), "AND", conjunction)})
-            _values.Add(value)
+            _conditions.Add(New Condition With {.Conjunction = If(String.IsNullOrEmpty(conjunction), "AND", conjunction), .Test = field & " " & [operator], .Value = value})
         End Sub
 
         ''' <summary>
@@ -20,12 +24,12 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' </summary>
         Public Function ToWhereClause(ByVal command As DbCommand) As String
             Dim clause As String = ""
-            For i As Integer = 0 To _items.Count - 1
+            For i As Integer = 0 To _conditions.Count - 1
                 Dim parameter As DbParameter = command.CreateParameter()
                 parameter.ParameterName = "@criteria" & i
-                parameter.Value = _values(i)
+                parameter.Value = _conditions(i).Value
                 command.Parameters.Add(parameter)
-                clause &= If(i = 0, " WHERE ", " " & _items(i)(2) & " ") & _items(i)(0) & " " & _items(i)(1) & " " & parameter.ParameterName
+                clause &= If(i = 0, " WHERE ", " " & _conditions(i).Conjunction & " ") & _conditions(i).Test & " " & parameter.ParameterName
             Next
             Return clause
         End Function

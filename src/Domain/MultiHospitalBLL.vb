@@ -6,7 +6,7 @@ Namespace Cylaza.Mediware.CAS.Domain
     ''' </summary>
     Public Class MultiHospitalBLL
         Public Function RetrieveAsDt(ByVal criteria As Criteria) As DataTable
-            Return DbHelper.GetDataTable("SELECT MH_Code, MultiHospitalName, Active FROM MULTIHOSPITAL", criteria)
+            Return DbHelper.GetDataTable("SELECT MH_Code, MultiHospitalName FROM MULTIHOSPITAL", criteria)
         End Function
     End Class
 End Namespace
