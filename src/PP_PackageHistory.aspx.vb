@@ -51,7 +51,8 @@ Partial Class PP_PackageHistory
             Dim dtBenifciary As New DataTable
             dtBenifciary = _ProfileBLL.GetLinkedPatients(Session("PortalUserCode"))
             If dtBenifciary.Rows.Count > 0 Then
-                Dim _dt = dtBenifciary.Select("PPN_ACTIVE=1").CopyToDataTable()
+                Dim _active = dtBenifciary.Select("PPN_ACTIVE=1")
+                Dim _dt = If(_active.Length > 0, _active.CopyToDataTable(), dtBenifciary.Clone())
                 cmbPatient.DataSource = _dt
                 cmbPatient.DataTextField = "PatientName"
                 cmbPatient.DataValueField = "PT_NO"
@@ -114,13 +115,14 @@ Partial Class PP_PackageHistory
 
             Dim Result As New Object
             Result = New PortalUserBLL().CancelPackage(_dto)
-            If TypeOf Result Is Boolean Then
-                If CBool(Result) = True Then
-                    _genFun.RunScript(Me, " $('#AppDialog01').hide();$('#BodyCover').hide();ShowError('info', 'Package cancelled successfully');", True)
-                    LoadHistory()
-                End If
+            If TypeOf Result Is Boolean AndAlso CBool(Result) = True Then
+                _genFun.RunScript(Me, " $('#AppDialog01').hide();$('#BodyCover').hide();ShowError('info', 'Package cancelled successfully');", True)
+                LoadHistory()
+            Else
+                _genFun.RunScript(Me, " $('#AppDialog01').hide();$('#BodyCover').hide();ShowError('error', 'Package could not be cancelled');", True)
             End If
         Catch ex As Exception
+            _genFun.RunScript(Me, " $('#AppDialog01').hide();$('#BodyCover').hide();ShowError('error', 'Package could not be cancelled');", True)
             _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub

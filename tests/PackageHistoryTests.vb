@@ -37,16 +37,21 @@ Public Class PackageHistoryTests
     End Sub
 
     <Fact>
-    Public Sub AFailureLoadingPatientsIsLoggedAndThePageStillOpens()
+    Public Sub AFailureLoadingHospitalsIsLoggedAndThePageStillOpens()
         Dim log As String = Path.Combine(Portal.SiteFolder(), "App_Data", "ErrorLog.txt")
         Dim before As Long = If(File.Exists(log), New FileInfo(log).Length, 0)
-        ' User 3's only link is inactive, so FillPatient's CopyToDataTable has no rows to copy.
-        Dim visit = Portal.SignedIn("3")
-        Assert.Equal({"301"}, visit.Bookings())
-        Assert.DoesNotContain("<option", Regex.Match(visit.Html, "<select name=""cmbPatient"".*?</select>", RegexOptions.Singleline).Value)
+        ' With no installation hospital, LoadHospital's Retrieve(...)(0) has no record to take.
+        Portal.Execute("DELETE FROM HOSPITAL WHERE HospitalCode = @p0", "MH01")
+        Try
+            Dim visit = Portal.SignedIn("1")
+            Assert.DoesNotContain("<option", Regex.Match(visit.Html, "<select name=""cmbHospital"".*?</select>", RegexOptions.Singleline).Value)
+            Assert.Contains("<option selected=""selected"" value=""All"">ALL</option>", visit.Html)
+        Finally
+            Portal.Execute("INSERT INTO HOSPITAL VALUES (@p0)", "MH01")
+        End Try
         Using reader As New StreamReader(log)
             reader.BaseStream.Seek(before, SeekOrigin.Begin)
-            Assert.Matches("Method : FillPatient , Exception: .*PackageHistory\.aspx[\s\S]*InvalidOperationException", reader.ReadToEnd())
+            Assert.Matches("Method : LoadHospital , Exception: [\s\S]*PackageHistory\.aspx[\s\S]*ArgumentOutOfRangeException", reader.ReadToEnd())
         End Using
     End Sub
 
@@ -88,6 +93,9 @@ Public Class PackageHistoryTests
         Assert.Contains("function ShowError(type, message)", visit.Html)
         Call New Portal().Send("/Scripts/jquery-1.10.2.min.js")
         Try
+            ' A booking that is no longer there is not cancelled: the overlay goes and the user is told.
+            visit.PostBack("btndummy", "hidpbslno", "999", "hidprslno", "999", "hidnewpat", "N")
+            Assert.Contains("$('#AppDialog01').hide();$('#BodyCover').hide();ShowError('error', 'Package could not be cancelled');", visit.Html)
             visit.PostBack("btndummy", "hidpbslno", "101", "hidprslno", "501", "hidnewpat", "N")
             Assert.Equal("Y", Portal.Execute("SELECT PBC_CANCEL FROM PACKAGEBOOKING WHERE PBC_SLNO = @p0", 101))
             Assert.Contains("ShowError('info', 'Package cancelled successfully')", visit.Html)
@@ -107,5 +115,7 @@ Public Class PackageHistoryTests
         Assert.Equal({"102", "104", "108"}, visit.Bookings())
         visit.PostBack("btndummy1", "cmbPatient", "All", "hidMemberslno", "")
         Assert.Equal(6, visit.Bookings().Count)
+        ' User 3's only link is inactive: the list still offers ALL.
+        Assert.Matches("<select name=""cmbPatient""[^>]*>\s*<option selected=""selected"" value=""All"">ALL</option>\s*</select>", Portal.SignedIn("3").Html)
     End Sub
 End Class
