@@ -6,7 +6,7 @@ Namespace Cylaza.Mediware.CAS.Domain
     ''' </summary>
     Public Class HospitalBLL
         ''' <summary>
-        ''' Returns the hospitals that fit the criteria, the installation's hospital first.
+        ''' Returns the installation's hospitals (the HOSPITAL table) that fit the criteria.
         ''' </summary>
         Public Function Retrieve(ByVal criteria As Criteria) As List(Of HospitalDto)
             Dim hospitals As New List(Of HospitalDto)
