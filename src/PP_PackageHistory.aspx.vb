@@ -25,8 +25,7 @@ Partial Class PP_PackageHistory
             Dim _HospitalBLL As New HospitalBLL
             Dim _MultiHospBLL As New MultiHospitalBLL
             Dim _Criteria As New Criteria
-            Dim _dtoHosp As New HospitalDto
-            _dtoHosp = _HospitalBLL.Retrieve(_Criteria)(0)
+            Dim _dtoHosp As HospitalDto = _HospitalBLL.Retrieve(_Criteria)(0)
 
             _Criteria.Add("Active", "=", "Y", "")
             cmbHospital.DataSource = _MultiHospBLL.RetrieveAsDt(_Criteria)
@@ -48,8 +47,7 @@ Partial Class PP_PackageHistory
     Private Sub FillPatient()
         Try
             Dim _ProfileBLL As New PortalUserBLL
-            Dim dtBenifciary As New DataTable
-            dtBenifciary = _ProfileBLL.GetLinkedPatients(Session("PortalUserCode"))
+            Dim dtBenifciary As DataTable = _ProfileBLL.GetLinkedPatients(Session("PortalUserCode"))
             If dtBenifciary.Rows.Count > 0 Then
                 Dim _active = dtBenifciary.Select("PPN_ACTIVE=1")
                 Dim _dt = If(_active.Length > 0, _active.CopyToDataTable(), dtBenifciary.Clone())
@@ -113,8 +111,7 @@ Partial Class PP_PackageHistory
             _dto.PrSlno = hidprslno.Value
             _dto.Isnewpatient = hidnewpat.Value
 
-            Dim Result As New Object
-            Result = New PortalUserBLL().CancelPackage(_dto)
+            Dim Result As Object = New PortalUserBLL().CancelPackage(_dto)
             If TypeOf Result Is Boolean AndAlso CBool(Result) = True Then
                 _genFun.RunScript(Me, " $('#AppDialog01').hide();$('#BodyCover').hide();ShowError('info', 'Package cancelled successfully');", True)
                 LoadHistory()
@@ -135,8 +132,7 @@ Partial Class PP_PackageHistory
         If cmbPatient.SelectedValue = "All" Then
             LoadHistory()
         Else
-            Dim _Selected As String = cmbPatient.SelectedValue
-            LoadHistory(Session("PortalUserCode").ToString, _Selected)
+            LoadHistory(Session("PortalUserCode").ToString, cmbPatient.SelectedValue)
         End If
 
     End Sub
