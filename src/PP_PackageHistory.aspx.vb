@@ -142,10 +142,10 @@ Partial Class PP_PackageHistory
             Dim dt As Date
             _genFun.ConvertToDate(CType(e.Item.FindControl("hidBookDt"), HtmlControls.HtmlInputHidden).Value, dt, "dd/MM/yyyy")
             If dt < DateTime.Now.Date.AddDays(-3) Then
-                CType(e.Item.FindControl("btnupdatecontact"), HtmlControls.HtmlGenericControl).Visible = False
+                e.Item.FindControl("btnupdatecontact").Visible = False
             End If
             If CType(e.Item.FindControl("hidcancel"), HtmlControls.HtmlInputHidden).Value = "Y" Then
-                CType(e.Item.FindControl("btnupdatecontact"), HtmlControls.HtmlGenericControl).Visible = False
+                e.Item.FindControl("btnupdatecontact").Visible = False
             End If
         End If
     End Sub
