@@ -86,6 +86,7 @@ Public Class PackageHistoryTests
             Portal.Execute("UPDATE MULTIHOSPITAL SET Active = @p0 WHERE MH_Code = @p1", "Y", "MH02")
         End Try
     End Sub
+
     <Fact>
     Public Sub CancellingABookingMarksItCancelledAndSaysSo()
         Dim visit = Portal.SignedIn("1")
